@@ -10,7 +10,7 @@ Public Class flash
         my_SerialPort.DiscardInBuffer()
         my_SerialPort.WriteLine("auto_send")
         wait1ms(cmd_wait)
-        status.Timer1.Enabled = True
+        get_status.Timer1.Enabled = True
         main.Timer1.Enabled = True
         main.Timer2.Enabled = True
         main.Timer3.Enabled = True
@@ -129,7 +129,7 @@ Public Class flash
     Private Sub flash_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' Stops polling and the controller's automatic sending so no other traffic mixes into the
         ' table bytes.
-        status.Timer1.Enabled = False
+        get_status.Timer1.Enabled = False
         main.Timer1.Enabled = False
         main.Timer2.Enabled = False
         main.Timer3.Enabled = False

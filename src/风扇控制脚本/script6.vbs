@@ -1,0 +1,3 @@
+Function LEVEL(mylevel,temp)
+LEVEL=mylevel
+End Function
