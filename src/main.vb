@@ -45,6 +45,10 @@ Public Class main
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        ' Mono's SerialPort raises no DataReceived, so there the status tick reads the frames.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso my_SerialPort.IsOpen Then
+            my_SerialPort_DataReceivedHandler(my_SerialPort, Nothing)
+        End If
         my_temp = ""
         my_speed = ""
         my_uid = ""

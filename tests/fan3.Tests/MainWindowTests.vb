@@ -86,6 +86,7 @@ Public Class MainWindowTests
     Public Sub Scripts_switch_fans_and_queue_levels_that_the_main_loop_sends()
         Run(Sub()
                 Connect()
+                Card.Sending = False
                 For i = 1 To 8
                     my_fan(i).script_enable = False
                 Next
@@ -119,6 +120,7 @@ Public Class MainWindowTests
     Public Sub Failing_script_is_logged_and_a_channel_whose_script_is_off_is_left_alone()
         Run(Sub()
                 Connect()
+                Card.Sending = False
                 For i = 1 To 8
                     my_fan(i).script_enable = False
                     fan_speed_level(i) = 0

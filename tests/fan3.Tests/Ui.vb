@@ -134,11 +134,11 @@ Friend Module Ui
         End SyncLock
     End Sub
 
-    ''' <summary>The card sends one frame; the handler runs once it is buffered, as on Windows.</summary>
+    ''' <summary>The card sends one frame; waits until the program's main.Timer1 has read it.</summary>
     Public Sub Receive(ByVal frame As Byte())
         my_SerialPort.DiscardInBuffer()
         Card.Send(frame)
         Until(Function() my_SerialPort.BytesToRead >= 55)
-        my_SerialPort_DataReceivedHandler(my_SerialPort, Nothing)
+        Until(Function() my_SerialPort.BytesToRead = 0)
     End Sub
 End Module
