@@ -408,10 +408,12 @@ Module my_Module
             End If
 
         Next
+        ' Line 32 holds the interval, so the eighth NTC type stands on line 36.
         For i = 1 To 8
-            NTC_temp_ntc_type(i) = Val(b(24 + i))
+            NTC_temp_ntc_type(i) = Val(b(If(i < 8, 24 + i, 36)))
         Next
-        main.Timer2.Interval = Val(b(32))
+        ' A timer interval must be at least 1 ms; the clamp below raises it to 1000.
+        main.Timer2.Interval = Math.Max(1, Val(b(32)))
         ' Intervals under 1000 ms are raised to 1000, so the seconds shown are at least 1.
         If main.Timer2.Interval < 1000 Then
             main.Timer2.Interval = 1000
@@ -424,7 +426,7 @@ Module my_Module
 
         get_status.Timer1.Interval = main.Timer2.Interval
 
-        main.Timer2.Interval = Val(b(32))
+        main.Timer2.Interval = get_status.Timer1.Interval
         ' These lines hold "True" or "False" as written by Boolean.ToString in save_setting_ini.
         ' Any other text makes CBool throw.
         main.RadioButton1.Checked = CBool(b(33))
@@ -439,8 +441,8 @@ Module my_Module
     End Sub
 
     Public Sub save_setting_ini()
-        ' Entries 0 and 36 to 40 stay Nothing and are written as empty lines. The saved file
-        ' therefore always has 41 lines, which covers the 36 lines load_setting_ini reads.
+        ' Entries 0 and 37 to 40 stay Nothing and are written as empty lines. The saved file
+        ' therefore always has 41 lines, which covers the 37 lines load_setting_ini reads.
         Dim b(40) As String
         Dim i As Byte
         For i = 1 To 8
@@ -456,7 +458,7 @@ Module my_Module
                 b(i + 16) = "0"
             End If
 
-            b(i + 24) = NTC_temp_ntc_type(i).ToString
+            b(If(i < 8, i + 24, 36)) = NTC_temp_ntc_type(i).ToString
         Next
 
         ' Stored in milliseconds, and load_setting_ini divides it by 1000 for display.

@@ -175,7 +175,7 @@ Public Class MainWindowTests
                     my_fan(i).selectindex = 8 - i
                     my_fan(i).script_enable = i Mod 2 = 0
                     my_fan(i).enable = i Mod 3 <> 0
-                    NTC_temp_ntc_type(i) = i Mod 4
+                    NTC_temp_ntc_type(i) = (i + 1) Mod 4
                 Next
                 Forms.main.Timer2.Interval = 6000
                 Forms.main.RadioButton3.Checked = True
@@ -193,8 +193,7 @@ Public Class MainWindowTests
                     Assert.Equal(i Mod 3 <> 0, my_fan(i).enable)
                     Assert.Equal(2, my_fan(i).fan_type)
                 Next
-                ' setting.ini keeps the interval where the eighth NTC type would stand.
-                Assert.Equal({1, 2, 3, 0, 1, 2, 3}, NTC_temp_ntc_type.Skip(1).Take(7))
+                Assert.Equal({2, 3, 0, 1, 2, 3, 0, 1}, NTC_temp_ntc_type.Skip(1))
                 Assert.True(Forms.main.RadioButton3.Checked)
                 Assert.Equal(6000, Forms.main.Timer2.Interval)
                 Assert.Equal(6000, Forms.get_status.Timer1.Interval)
