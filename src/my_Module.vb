@@ -299,27 +299,27 @@ Module my_Module
                 uid(7) = ask_buffer(6)
                 uid(8) = ask_buffer(7)
                 uid(9) = ask_buffer(8)
-                LM75_temp = ask_buffer(14) << 0 Or ask_buffer(15)
+                LM75_temp = CShort(ask_buffer(14)) << 8 Or ask_buffer(15)
 
-                ' All eight channels are converted with the table row of channel 1. That value
-                ' must be 0 to 3, and it is narrowed to Byte.
+                ' Each channel is converted with the table row of its own NTC type, which must be
+                ' 0 to 3, and it is narrowed to Byte.
                 NTC_temp(0) = get_temp_fun(ask_buffer(17), NTC_temp_ntc_type(1))
-                NTC_temp(1) = get_temp_fun(ask_buffer(18), NTC_temp_ntc_type(1))
-                NTC_temp(2) = get_temp_fun(ask_buffer(19), NTC_temp_ntc_type(1))
-                NTC_temp(3) = get_temp_fun(ask_buffer(20), NTC_temp_ntc_type(1))
-                NTC_temp(4) = get_temp_fun(ask_buffer(21), NTC_temp_ntc_type(1))
-                NTC_temp(5) = get_temp_fun(ask_buffer(22), NTC_temp_ntc_type(1))
-                NTC_temp(6) = get_temp_fun(ask_buffer(23), NTC_temp_ntc_type(1))
-                NTC_temp(7) = get_temp_fun(ask_buffer(24), NTC_temp_ntc_type(1))
+                NTC_temp(1) = get_temp_fun(ask_buffer(18), NTC_temp_ntc_type(2))
+                NTC_temp(2) = get_temp_fun(ask_buffer(19), NTC_temp_ntc_type(3))
+                NTC_temp(3) = get_temp_fun(ask_buffer(20), NTC_temp_ntc_type(4))
+                NTC_temp(4) = get_temp_fun(ask_buffer(21), NTC_temp_ntc_type(5))
+                NTC_temp(5) = get_temp_fun(ask_buffer(22), NTC_temp_ntc_type(6))
+                NTC_temp(6) = get_temp_fun(ask_buffer(23), NTC_temp_ntc_type(7))
+                NTC_temp(7) = get_temp_fun(ask_buffer(24), NTC_temp_ntc_type(8))
                 'FAN
-                speed(1) = (CLng(ask_buffer(26) Or (ask_buffer(34) << 0)))
-                speed(2) = (CLng(ask_buffer(27) Or (ask_buffer(35) << 0)))
-                speed(3) = (CLng(ask_buffer(28) Or (ask_buffer(36) << 0)))
-                speed(4) = (CLng(ask_buffer(29) Or (ask_buffer(37) << 0)))
-                speed(5) = (CLng(ask_buffer(30) Or (ask_buffer(38) << 0)))
-                speed(6) = (CLng(ask_buffer(31) Or (ask_buffer(39) << 0)))
-                speed(7) = (CLng(ask_buffer(32) Or (ask_buffer(40) << 0)))
-                speed(8) = (CLng(ask_buffer(33) Or (ask_buffer(41) << 0)))
+                speed(1) = (CLng(ask_buffer(26) Or (CLng(ask_buffer(34)) << 8)))
+                speed(2) = (CLng(ask_buffer(27) Or (CLng(ask_buffer(35)) << 8)))
+                speed(3) = (CLng(ask_buffer(28) Or (CLng(ask_buffer(36)) << 8)))
+                speed(4) = (CLng(ask_buffer(29) Or (CLng(ask_buffer(37)) << 8)))
+                speed(5) = (CLng(ask_buffer(30) Or (CLng(ask_buffer(38)) << 8)))
+                speed(6) = (CLng(ask_buffer(31) Or (CLng(ask_buffer(39)) << 8)))
+                speed(7) = (CLng(ask_buffer(32) Or (CLng(ask_buffer(40)) << 8)))
+                speed(8) = (CLng(ask_buffer(33) Or (CLng(ask_buffer(41)) << 8)))
 
                 ' Bytes 43 to 50 hold the levels for fans 1 to 8, and slot 0 keeps its initial
                 ' 255.

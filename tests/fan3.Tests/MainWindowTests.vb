@@ -46,24 +46,25 @@ Public Class MainWindowTests
         Run(Sub()
                 Connect()
                 Card.Sending = False
-                NTC_temp_ntc_type(1) = 0
+                ' Each channel converts with its own NTC type: the second with row 1.
+                NTC_temp_ntc_type = {0, 0, 1, 0, 0, 0, 0, 0, 0}
                 Card.Ntc = New Byte() {128, 192, 128, 128, 128, 128, 128, 128}
                 For i = 0 To 7
-                    Card.Speeds(i) = 10 * i + 5
+                    Card.Speeds(i) = 1000 * i + 5
                     Card.Levels(i + 1) = 20 * i
                     Card.Uid(i) = &HA0 + i
                 Next
-                Card.LM75 = 31
+                Card.LM75 = 300
                 Card.Version = New Byte() {1, 2, 10}
                 Receive(Card.Frame())
-                Assert.Equal({45, 22}, NTC_temp.Take(2))
-                Assert.Equal({5L, 15, 25, 35, 45, 55, 65, 75}, speed.Skip(1))
+                Assert.Equal({45, 76}, NTC_temp.Take(2))
+                Assert.Equal({5L, 1005, 2005, 3005, 4005, 5005, 6005, 7005}, speed.Skip(1))
                 Assert.Equal(New Byte() {0, 20, 40, 60, 80, 100, 120, 140}, fan_speed_level.Skip(1))
-                Assert.Equal(31, LM75_temp)
+                Assert.Equal(300, LM75_temp)
                 Assert.Equal("1210", ver)
                 Assert.Equal(New Byte() {&HA0, &HA1, &HA2, &HA3, &HA4, &HA5, &HA6, &HA7}, uid.Skip(2))
                 Assert.True(Until(Function() Forms.main.Label4.Text.Contains("1210")))
-                Assert.Contains("温度:25 2 25", Forms.main.Label4.Text)
+                Assert.Contains("温度:25 56 25", Forms.main.Label4.Text)
                 Assert.Contains("UID:A0A1A2A3A4A5A6A7", Forms.main.Label4.Text)
 
                 Card.Version = New Byte() {9, 9, 9}
