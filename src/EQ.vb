@@ -156,16 +156,16 @@ Public Class EQ
         Dim setting(10) As Integer
         Dim step_length As Single
         Dim index As Byte
-        setting(0) = CInt(TextBox1.Text)
-        setting(1) = CInt(TextBox2.Text)
-        setting(2) = CInt(TextBox3.Text)
-        setting(3) = CInt(TextBox4.Text)
-        setting(4) = CInt(TextBox5.Text)
-        setting(5) = CInt(TextBox6.Text)
-        setting(6) = CInt(TextBox7.Text)
-        setting(7) = CInt(TextBox8.Text)
-        setting(8) = CInt(TextBox9.Text)
-        setting(9) = CInt(TextBox10.Text)
+        setting(0) = CInt(Val(TextBox1.Text))
+        setting(1) = CInt(Val(TextBox2.Text))
+        setting(2) = CInt(Val(TextBox3.Text))
+        setting(3) = CInt(Val(TextBox4.Text))
+        setting(4) = CInt(Val(TextBox5.Text))
+        setting(5) = CInt(Val(TextBox6.Text))
+        setting(6) = CInt(Val(TextBox7.Text))
+        setting(7) = CInt(Val(TextBox8.Text))
+        setting(8) = CInt(Val(TextBox9.Text))
+        setting(9) = CInt(Val(TextBox10.Text))
         ' This sentinel only keeps index \ 10 + 1 in range at index 90 (70 °C). Because index Mod
         ' 10 is 0 there, 255 never enters a saved level.
         setting(10) = 255
@@ -249,7 +249,7 @@ Public Class EQ
                     str_value = "0" & Hex(temp_hex(index1 + 20)) & "H "
                 End If
                 flash.TextBox1.Text = flash.TextBox1.Text + str_value & " "
-                If (index1 + 20) Mod 10 = 15 Then
+                If (index1 + 20) Mod 16 = 15 Then
                     flash.TextBox1.Text = flash.TextBox1.Text + vbCrLf
                 End If
             Next
@@ -368,7 +368,7 @@ Public Class EQ
         EQ_script.Text = "EQ(脚本生成器, 请右键选择复制脚本, 然后粘贴到相关通道脚本里面)"
         ' These slopes are not rounded, unlike the file writer, so script levels can differ from
         ' the saved file. For 0 to 254, 9 °C becomes CInt(228.6) = 229 here but 225 in the file.
-        temp(0) = (CInt(TextBox2.Text) - CInt(TextBox1.Text)) / 10
+        temp(0) = (Val(TextBox2.Text) - Val(TextBox1.Text)) / 10
         temp(1) = (Val(TextBox3.Text) - Val(TextBox2.Text)) / 10
         temp(2) = (Val(TextBox4.Text) - Val(TextBox3.Text)) / 10
         temp(3) = (Val(TextBox5.Text) - Val(TextBox4.Text)) / 10
@@ -424,9 +424,9 @@ Public Class EQ
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox9.Text) + temp(8) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
-        ' 70 °C takes the last anchor as typed, with no interpolation.
+        ' 70 °C takes the last anchor, with no interpolation.
         EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case 70:"
-        EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + TextBox10.Text + vbCrLf
+        EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox10.Text)).ToString + vbCrLf
         ' Temperatures outside -20 to 70 return the level passed in unchanged, unlike the file,
         ' which covers up to 107.
         EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case else "

@@ -28,6 +28,8 @@ Public Class EqTests
                 For n = 0 To 9
                     Anchors()(n).Text = levels(n).ToString
                 Next
+                ' A cleared box saves as 0.
+                eq.TextBox5.Text = ""
                 eq.Button2.PerformClick()
                 Dim lines = IO.File.ReadAllLines(Application.StartupPath & "/EQ_set2.ini")
                 Assert.Equal(128, lines.Length)
@@ -91,6 +93,15 @@ Public Class EqTests
                 Assert.Equal(229, CInt(engine.Run("LEVEL", 77, 9)))
                 Assert.Equal(77, CInt(engine.Run("LEVEL", 77, -21)))
                 Assert.Equal(77, CInt(engine.Run("LEVEL", 77, 71)))
+
+                ' Cleared boxes give 0.
+                Forms.EQ.TextBox1.Text = ""
+                Forms.EQ.TextBox10.Text = ""
+                Forms.EQ.Button5.PerformClick()
+                engine.Reset()
+                engine.AddCode(Forms.EQ_script.TextBox1.Text)
+                Assert.Equal(0, CInt(engine.Run("LEVEL", 77, -20)))
+                Assert.Equal(0, CInt(engine.Run("LEVEL", 77, 70)))
 
                 Dim window = Forms.EQ_script
                 window.Button1.PerformClick()
