@@ -82,15 +82,24 @@ Public Class flash
         ' Each channel sends 128 bytes, one per temperature from -20 to 107.
         For i = 1 To 8
             s.Reset()
-            s.AddCode(my_fan(i).code)
+            Try
+                s.AddCode(my_fan(i).code)
+            Catch ex As Exception
+                ' A script that does not compile then fails in Run, for every temperature.
+            End Try
             mystr = ""
             ' 12.5% per channel, so channel 8 shows 100%.
             Label2.Text = (i * 12.5).ToString & "%"
             System.Threading.Thread.Sleep(flash_wait_time * 10)
             For j = -20 To 107
-                ' The script must define LEVEL taking two arguments; a result outside 0..255 fails
-                ' the conversion to Byte.
-                temp_array(0) = s.Run("LEVEL", &HFF, j)
+                ' The script must define LEVEL taking two arguments; a result outside 0..255 is
+                ' clamped, and a failing script is logged and sends 255, so all 128 bytes go out.
+                Try
+                    temp_array(0) = Math.Min(Math.Max(CInt(s.Run("LEVEL", &HFF, j)), 0), 255)
+                Catch ex As Exception
+                    temp_array(0) = &HFF
+                    TextBox1.Text = TextBox1.Text & "第" & Str(i) & "脚本运行错误" & Str(j) & vbCrLf
+                End Try
                 my_SerialPort.Write(temp_array, 0, 1)
                 data_array(((i - 1) * 128) + j + 20) = temp_array(0)
                 ' Pads the hex dump to two digits, e.g. 5 shows as 05H.
@@ -154,17 +163,17 @@ Public Class flash
 
         For i = 1 To 8
             inputStr = InputBox("请输入要刷入" & Str(i) & "通道的默认档位(64)(0~255):", "设置各通道档位", 32)
-            ' Cancel returns an empty string and leaves before anything is sent; non-numeric text
-            ' fails in CInt.
+            ' Cancel returns an empty string and leaves before anything is sent; other text is read
+            ' with Val, so text that is no number gives 0.
             If inputStr = "" Then
                 Exit Sub
-            ElseIf CInt(inputStr) < 0 Then
+            ElseIf Val(inputStr) < 0 Then
                 ' Out-of-range entries are clamped to 0..255.
                 default_vl(i) = 0
-            ElseIf CInt(inputStr) > 255 Then
+            ElseIf Val(inputStr) > 255 Then
                 default_vl(i) = 255
-            ElseIf CInt(inputStr) < 256 And CInt(inputStr) >= 0 Then
-                default_vl(i) = CByte(inputStr)
+            ElseIf Val(inputStr) < 256 And Val(inputStr) >= 0 Then
+                default_vl(i) = CByte(Val(inputStr))
             End If
         Next i
 

@@ -25,6 +25,18 @@ Public Class FlashTests
                 Assert.True(Got("change_set"))
                 Assert.True(Forms.flash.Button1.Enabled)
 
+                ' Levels outside 0..255 are clamped; a failing script sends 255 and is logged.
+                my_fan(1).code = "Function LEVEL(mylevel,temp)" & vbCrLf & "If temp = 20 Then Err.Raise(5)" & vbCrLf & "LEVEL = temp * 10" & vbCrLf & "End Function"
+                Forget()
+                Forms.flash.Button1.PerformClick()
+                Assert.True(Until(Function() Got("save_myset")))
+                For j = -20 To 107
+                    expected(j + 20) = If(j = 20, 255, Math.Min(Math.Max(j * 10, 0), 255))
+                Next
+                Assert.Equal(expected, Card.Tables)
+                Assert.Contains("第 1脚本运行错误 20", Forms.flash.TextBox1.Text)
+                Assert.True(Forms.flash.Button1.Enabled)
+
                 Forms.flash.Button2.PerformClick()
                 Assert.True(Until(Function() Got("auto_send")))
                 Assert.True(Forms.get_status.Timer1.Enabled)
@@ -38,11 +50,12 @@ Public Class FlashTests
                 Connect()
                 Forms.main.Button2.PerformClick()
                 Forms.flash.flash_wait_time = 0
-                Answer("300", "-5", "64", "0", "255", "128", "1", "2")
+                Answer("300", "-5", "64", "0", "255", "128", "abc", "2")
                 Forget()
                 Forms.flash.Button3.PerformClick()
                 Assert.True(Until(Function() Got("save_myset")))
-                Dim levels As Byte() = {255, 0, 64, 0, 255, 128, 1, 2}
+                ' Text that is no number reads as 0.
+                Dim levels As Byte() = {255, 0, 64, 0, 255, 128, 0, 2}
                 Assert.Equal(Enumerable.Range(0, 1024).Select(Function(i) levels(i \ 128)), Card.Tables)
 
                 Answer("10", Nothing)
