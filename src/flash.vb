@@ -82,11 +82,7 @@ Public Class flash
         ' Each channel sends 128 bytes, one per temperature from -20 to 107.
         For i = 1 To 8
             s.Reset()
-            Try
-                s.AddCode(my_fan(i).code)
-            Catch ex As Exception
-                ' A script that does not compile then fails in Run, for every temperature.
-            End Try
+            s.AddCode(my_fan(i).code)
             mystr = ""
             ' 12.5% per channel, so channel 8 shows 100%.
             Label2.Text = (i * 12.5).ToString & "%"
