@@ -161,7 +161,6 @@ Module my_Module
     'procedimientos
     Public Sub send_set()
         Dim set_buf(18) As Byte
-        Dim set2 As Byte
         ' Offsets 0 to 9 are a fixed ten-byte header, followed by one byte per fan at offsets 10
         ' to 17.
         set_buf(0) = 99
@@ -180,8 +179,7 @@ Module my_Module
             ' The high nibble holds the low four bits of selectindex and the low nibble holds
             ' fan_type. For example, selectindex 3 with fan_type 1 gives &H31 (49). fan_type is
             ' not masked, so it must stay within 0 to 15 or it spills into the index bits.
-            set2 = ((my_fan(i).selectindex << 4) And &HF0) Or my_fan(i).fan_type
-            set_buf(9 + i) = set2
+            set_buf(9 + i) = ((my_fan(i).selectindex << 4) And &HF0) Or my_fan(i).fan_type
         Next
 
         ' Pending input is cleared before sending, so any bytes read afterwards arrived after this
@@ -208,7 +206,7 @@ Module my_Module
     End Sub
 
     Public Sub init_all()
-        Dim i As Integer, a As Object = 0
+        Dim i As Integer
         'Configuracion del puerto serie 
         my_SerialPort.BaudRate = 2000000
         ' NewLine only affects ReadLine and WriteLine, while the frame handler reads raw bytes.
@@ -264,7 +262,7 @@ Module my_Module
 
     Public Sub my_SerialPort_DataReceivedHandler(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
         Dim len As Long = my_SerialPort.BytesToRead
-        Dim i As Integer, a As Object = 0
+        Dim i As Integer
 
         ' Nothing is read until a whole 55-byte frame is buffered, and smaller counts wait for a
         ' later event.
@@ -312,14 +310,14 @@ Module my_Module
                 NTC_temp(6) = get_temp_fun(ask_buffer(23), NTC_temp_ntc_type(7))
                 NTC_temp(7) = get_temp_fun(ask_buffer(24), NTC_temp_ntc_type(8))
                 'FAN
-                speed(1) = (CLng(ask_buffer(26) Or (CLng(ask_buffer(34)) << 8)))
-                speed(2) = (CLng(ask_buffer(27) Or (CLng(ask_buffer(35)) << 8)))
-                speed(3) = (CLng(ask_buffer(28) Or (CLng(ask_buffer(36)) << 8)))
-                speed(4) = (CLng(ask_buffer(29) Or (CLng(ask_buffer(37)) << 8)))
-                speed(5) = (CLng(ask_buffer(30) Or (CLng(ask_buffer(38)) << 8)))
-                speed(6) = (CLng(ask_buffer(31) Or (CLng(ask_buffer(39)) << 8)))
-                speed(7) = (CLng(ask_buffer(32) Or (CLng(ask_buffer(40)) << 8)))
-                speed(8) = (CLng(ask_buffer(33) Or (CLng(ask_buffer(41)) << 8)))
+                speed(1) = ask_buffer(26) Or CLng(ask_buffer(34)) << 8
+                speed(2) = ask_buffer(27) Or CLng(ask_buffer(35)) << 8
+                speed(3) = ask_buffer(28) Or CLng(ask_buffer(36)) << 8
+                speed(4) = ask_buffer(29) Or CLng(ask_buffer(37)) << 8
+                speed(5) = ask_buffer(30) Or CLng(ask_buffer(38)) << 8
+                speed(6) = ask_buffer(31) Or CLng(ask_buffer(39)) << 8
+                speed(7) = ask_buffer(32) Or CLng(ask_buffer(40)) << 8
+                speed(8) = ask_buffer(33) Or CLng(ask_buffer(41)) << 8
 
                 ' Bytes 43 to 50 hold the levels for fans 1 to 8, and slot 0 keeps its initial
                 ' 255.
@@ -348,34 +346,28 @@ Module my_Module
     ''' result is that index itself.
     ''' </summary>
     Public Function get_temp_fun(ByVal adc_data As Integer, ByVal ntc_type As Byte) As Integer
-        Dim temp_temp_result As Integer
-        Dim x = 0
-        Dim xx As Byte
-        Dim dot1 As Single
+        Dim tries = 0
+        Dim column As Byte
+        Dim ratio As Single
         Do
             ' The ratio is 100*adc/(256-adc). For example, adc 128 gives 12800/128 = 100, which
             ' first matches row 0 at column 45, so the result is 45.
-            dot1 = (100 * adc_data) / (256 - adc_data)
-            ' Each row descends, so the scan stops at the first entry not above dot1. If none
-            ' matches, xx is left at 190. ntc_type must be 0 to 3 because the table has four rows.
-            For xx = 0 To 189
-                If (dot1 >= ntc(ntc_type, xx)) Then Exit For
+            ratio = (100 * adc_data) / (256 - adc_data)
+            ' Each row descends, so the scan stops at the first entry not above the ratio. If none
+            ' matches, column is left at 190. ntc_type must be 0 to 3 because the table has four rows.
+            For column = 0 To 189
+                If (ratio >= ntc(ntc_type, column)) Then Exit For
             Next
-            x = x + 1
-        Loop While (xx > 150) And (x < 3)
+            tries = tries + 1
+        Loop While (column > 150) And (tries < 3)
 
-
-
-        temp_temp_result = xx
         ' Column 0 means the ratio is at or above the first entry (adc 255 gives 25500). That case
         ' is reported as -253 instead of 0.
-        If (temp_temp_result = 0) Then
-            temp_temp_result = -1 * (253)
+        If column = 0 Then
+            Return -253
         End If
 
-        Return temp_temp_result
-
-
+        Return column
     End Function
 
 
@@ -426,7 +418,6 @@ Module my_Module
 
         get_status.Timer1.Interval = main.Timer2.Interval
 
-        main.Timer2.Interval = get_status.Timer1.Interval
         ' These lines hold "True" or "False" as written by Boolean.ToString in save_setting_ini.
         ' Any other text makes CBool throw.
         main.RadioButton1.Checked = CBool(b(33))
