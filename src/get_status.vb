@@ -2,7 +2,7 @@ Public Class get_status
 
 
     Dim temp_get_error(8) As Byte
-    Dim t As Long
+    Dim tick_count As Long
 
 
     Private Sub get_card_status()
@@ -15,50 +15,50 @@ Public Class get_status
         For ch = 1 To 8
             If my_fan(ch).script_enable Then
                 Try
-                    Dim ii As Integer
+                    Dim level As Integer
                     Select Case my_fan(ch).selectindex
                         Case 0, 1, 2, 3, 4, 5, 6, 7
                             ' For channels 0 to 7, the script receives the NTC value minus 20.
                             ' Other sources are passed unchanged.
-                            ii = my_sc(ch).Run("LEVEL", fan_speed_level(ch), NTC_temp(my_fan(ch).selectindex) - 20)
+                            level = my_sc(ch).Run("LEVEL", fan_speed_level(ch), NTC_temp(my_fan(ch).selectindex) - 20)
                         Case 8
-                            ii = my_sc(ch).Run("LEVEL", fan_speed_level(ch), LM75_temp)
+                            level = my_sc(ch).Run("LEVEL", fan_speed_level(ch), LM75_temp)
                         Case 9
-                            ii = my_sc(ch).Run("LEVEL", fan_speed_level(ch), GPU_TEMP)
+                            level = my_sc(ch).Run("LEVEL", fan_speed_level(ch), GPU_TEMP)
                         Case 10
-                            ii = my_sc(ch).Run("LEVEL", fan_speed_level(ch), CPU_TEMP)
+                            level = my_sc(ch).Run("LEVEL", fan_speed_level(ch), CPU_TEMP)
                         Case Else
                             ' Index 11 and above map down by nine, so 11 reads soft_temp(2).
-                            ii = my_sc(ch).Run("LEVEL", fan_speed_level(ch), soft_temp(my_fan(ch).selectindex - 9))
+                            level = my_sc(ch).Run("LEVEL", fan_speed_level(ch), soft_temp(my_fan(ch).selectindex - 9))
                     End Select
 
                     ' Rounds an odd level up to the next even one, because the level is halved
                     ' when queued. For example, 101 becomes 102 and is sent as 51.
-                    If ii Mod 2 = 1 And ii < 255 Then
-                        ii = ii + 1      '255级
+                    If level Mod 2 = 1 And level < 255 Then
+                        level = level + 1      '255级
                     End If
 
                     ' Acts only when the script's level differs from the level the card last
                     ' reported through get_levels.
-                    If ii <> fan_speed_level(ch) Then
+                    If level <> fan_speed_level(ch) Then
 
 
                         ' An odd 255 skips the rounding above and is clamped here, so the largest
                         ' value sent is 254 / 2 = 127.
-                        If ii > 254 Then       '255级0-254
-                            ii = 254
+                        If level > 254 Then       '255级0-254
+                            level = 254
                         End If
 
                         ' A negative level switches the fan off, and any other level switches it
                         ' on. This happens before the speed command is queued.
-                        If ii < 0 Then
+                        If level < 0 Then
                             my_fan(ch).enable = False
                             my_SerialPort.DiscardInBuffer()
                             my_SerialPort.WriteLine("close_afan" & Chr(ch))
                             wait1ms(cmd_wait)
                         End If
 
-                        If ii >= 0 Then
+                        If level >= 0 Then
 
                             my_fan(ch).enable = True
 
@@ -72,7 +72,7 @@ Public Class get_status
 
                             ' Slots 1 to 8 are used as a ring. A ninth queued command overwrites
                             ' slot 1.
-                            send_cmd_buf(send_cmd_buf_p) = "set_ch0" & Chr(ch + 48) & Chr(ii / 2)
+                            send_cmd_buf(send_cmd_buf_p) = "set_ch0" & Chr(ch + 48) & Chr(level / 2)
                             '不能立刻发送，否则可能卡死，必须在主循环中发送
                             send_cmd_buf_p = send_cmd_buf_p + 1
                             If send_cmd_buf_p > 8 Then
@@ -96,8 +96,8 @@ Public Class get_status
         ' The timer is stopped so a slow tick cannot overlap the next one. It restarts only when
         ' no fan_setting form is open.
         Timer1.Enabled = False
-        t = t + 1
-        TextBox2.Text = t
+        tick_count = tick_count + 1
+        TextBox2.Text = tick_count
 
         If my_SerialPort.IsOpen Then
 
