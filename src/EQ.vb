@@ -202,10 +202,7 @@ Public Class EQ
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim temp_hex(200) As Byte
-        Dim arr_int(10) As Integer
         Dim index As Integer
-        Dim temp(8), re_temp(1) As Byte
-        Dim read_data(1024), write_data(1024) As Byte
         Dim str_value As String = ""
         ' The dialog stays hidden during the upload and is shown again only before it closes.
         Me.Visible = False
@@ -334,7 +331,6 @@ Public Class EQ
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim temp_hex() As String
-        Dim arr_int(10) As Integer
         Dim index As Integer
         ' Holds up to 201 lines, and the files written here have 128.
         ReDim temp_hex(200)

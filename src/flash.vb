@@ -56,7 +56,6 @@ Public Class flash
         s.Language = "VBScript"
         Dim temp_array(1) As Byte
         Dim data_array(1024) As Byte
-        Dim wave_array(1024) As Byte
         Dim mystr As String = ""
         Dim i, j As Integer
 
@@ -152,7 +151,6 @@ Public Class flash
         Dim default_vl(8) As Byte
         Dim temp_array(1) As Byte
         Dim data_array(1024) As Byte
-        Dim wave_array(1024) As Byte
         Dim inputStr As String
         Dim mystr As String = ""
         Dim i, j As Integer
