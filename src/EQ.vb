@@ -2,7 +2,7 @@ Public Class EQ
     ''' <summary>
     ''' Indexes 0 to 127 hold the generated level for -20 to 107 °C, at index = temperature + 20.
     ''' </summary>
-    Dim arr(128) As String
+    Dim levels(128) As String
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Close()
     End Sub
@@ -178,23 +178,23 @@ Public Class EQ
             ' The step is rounded before it is multiplied, so a decade may not reach its next
             ' anchor. For 0 to 254 the step is 25.4, rounded to 25, so 29 °C gets 225 and 30 °C
             ' jumps to 254.
-            arr(index) = Math.Round(setting(index \ 10) + (index Mod 10) * Math.Round(step_length / 10)).ToString
+            levels(index) = Math.Round(setting(index \ 10) + (index Mod 10) * Math.Round(step_length / 10)).ToString
             If index > 19 Then
                 ' The leading space on non-negative temperatures keeps every line the same width.
                 ' The level is always the last three characters, which is all the readers take.
-                PrintLine(1, " " & Format(index - 20, "00") & "C:LEVEL=" & Format(CInt(arr(index)), "000"))
+                PrintLine(1, " " & Format(index - 20, "00") & "C:LEVEL=" & Format(CInt(levels(index)), "000"))
             Else
-                PrintLine(1, Format(index - 20, "00") & "C:LEVEL=" & Format(Val(arr(index)), "000"))
+                PrintLine(1, Format(index - 20, "00") & "C:LEVEL=" & Format(Val(levels(index)), "000"))
             End If
             index += 1
         Loop While index <= 90
         ' Lines for 71 to 107 °C are fixed at 255, so every file has exactly 128 lines.
         For index = 91 To 127
-            arr(index) = "255"
+            levels(index) = "255"
             If index > 19 Then
-                PrintLine(1, " " & Format(index - 20, "00") & "C:LEVEL=" & Format(CInt(arr(index)), "000"))
+                PrintLine(1, " " & Format(index - 20, "00") & "C:LEVEL=" & Format(CInt(levels(index)), "000"))
             Else
-                PrintLine(1, Format(index - 20, "00") & "C:LEVEL=" & Format(Val(arr(index)), "000"))
+                PrintLine(1, Format(index - 20, "00") & "C:LEVEL=" & Format(Val(levels(index)), "000"))
             End If
         Next
         FileClose(1)
@@ -330,26 +330,25 @@ Public Class EQ
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim temp_hex() As String
-        Dim index As Integer
         ' Holds up to 201 lines, and the files written here have 128.
-        ReDim temp_hex(200)
+        Dim lines(200) As String
+        Dim index As Integer
         FileOpen(1, Application.StartupPath + "/EQ_set" + ComboBox1.SelectedIndex.ToString + ".ini", OpenMode.Input)
         While Not EOF(1)
-            temp_hex(index) = LineInput(1)
+            lines(index) = LineInput(1)
             index += 1
         End While
         FileClose(1)
-        TextBox1.Text = Microsoft.VisualBasic.Right(temp_hex(0), 3)
-        TextBox2.Text = Microsoft.VisualBasic.Right(temp_hex(10), 3)
-        TextBox3.Text = Microsoft.VisualBasic.Right(temp_hex(20), 3)
-        TextBox4.Text = Microsoft.VisualBasic.Right(temp_hex(30), 3)
-        TextBox5.Text = Microsoft.VisualBasic.Right(temp_hex(40), 3)
-        TextBox6.Text = Microsoft.VisualBasic.Right(temp_hex(50), 3)
-        TextBox7.Text = Microsoft.VisualBasic.Right(temp_hex(60), 3)
-        TextBox8.Text = Microsoft.VisualBasic.Right(temp_hex(70), 3)
-        TextBox9.Text = Microsoft.VisualBasic.Right(temp_hex(80), 3)
-        TextBox10.Text = Microsoft.VisualBasic.Right(temp_hex(90), 3)
+        TextBox1.Text = Microsoft.VisualBasic.Right(lines(0), 3)
+        TextBox2.Text = Microsoft.VisualBasic.Right(lines(10), 3)
+        TextBox3.Text = Microsoft.VisualBasic.Right(lines(20), 3)
+        TextBox4.Text = Microsoft.VisualBasic.Right(lines(30), 3)
+        TextBox5.Text = Microsoft.VisualBasic.Right(lines(40), 3)
+        TextBox6.Text = Microsoft.VisualBasic.Right(lines(50), 3)
+        TextBox7.Text = Microsoft.VisualBasic.Right(lines(60), 3)
+        TextBox8.Text = Microsoft.VisualBasic.Right(lines(70), 3)
+        TextBox9.Text = Microsoft.VisualBasic.Right(lines(80), 3)
+        TextBox10.Text = Microsoft.VisualBasic.Right(lines(90), 3)
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
@@ -359,20 +358,20 @@ Public Class EQ
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim temp(8) As Double
+        Dim slope(8) As Double
         Dim a As Integer
         EQ_script.Text = "EQ(脚本生成器, 请右键选择复制脚本, 然后粘贴到相关通道脚本里面)"
         ' These slopes are not rounded, unlike the file writer, so script levels can differ from
         ' the saved file. For 0 to 254, 9 °C becomes CInt(228.6) = 229 here but 225 in the file.
-        temp(0) = (Val(TextBox2.Text) - Val(TextBox1.Text)) / 10
-        temp(1) = (Val(TextBox3.Text) - Val(TextBox2.Text)) / 10
-        temp(2) = (Val(TextBox4.Text) - Val(TextBox3.Text)) / 10
-        temp(3) = (Val(TextBox5.Text) - Val(TextBox4.Text)) / 10
-        temp(4) = (Val(TextBox6.Text) - Val(TextBox5.Text)) / 10
-        temp(5) = (Val(TextBox7.Text) - Val(TextBox6.Text)) / 10
-        temp(6) = (Val(TextBox8.Text) - Val(TextBox7.Text)) / 10
-        temp(7) = (Val(TextBox9.Text) - Val(TextBox8.Text)) / 10
-        temp(8) = (Val(TextBox10.Text) - Val(TextBox9.Text)) / 10
+        slope(0) = (Val(TextBox2.Text) - Val(TextBox1.Text)) / 10
+        slope(1) = (Val(TextBox3.Text) - Val(TextBox2.Text)) / 10
+        slope(2) = (Val(TextBox4.Text) - Val(TextBox3.Text)) / 10
+        slope(3) = (Val(TextBox5.Text) - Val(TextBox4.Text)) / 10
+        slope(4) = (Val(TextBox6.Text) - Val(TextBox5.Text)) / 10
+        slope(5) = (Val(TextBox7.Text) - Val(TextBox6.Text)) / 10
+        slope(6) = (Val(TextBox8.Text) - Val(TextBox7.Text)) / 10
+        slope(7) = (Val(TextBox9.Text) - Val(TextBox8.Text)) / 10
+        slope(8) = (Val(TextBox10.Text) - Val(TextBox9.Text)) / 10
 
         EQ_script.TextBox1.Text = ""
         EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "Function LEVEL(mylevel,temp)'本句不要改动,LEVEL为0-255,LEVEL<0停转,temp为所选通道的温度，mylevel是原档位" & vbCrLf
@@ -381,44 +380,44 @@ Public Class EQ
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
             ' (a + 20) Mod 10 is the offset within the decade, 0 to 9, including for negative
             ' temperatures.
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox1.Text) + temp(0) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox1.Text) + slope(0) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
         For a = -10 To -1
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox2.Text) + temp(1) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox2.Text) + slope(1) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
         For a = 0 To 9
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox3.Text) + temp(2) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox3.Text) + slope(2) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
         For a = 10 To 19
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox4.Text) + temp(3) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox4.Text) + slope(3) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
 
         For a = 20 To 29
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox5.Text) + temp(4) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox5.Text) + slope(4) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
 
         For a = 30 To 39
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox6.Text) + temp(5) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox6.Text) + slope(5) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
 
         For a = 40 To 49
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox7.Text) + temp(6) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox7.Text) + slope(6) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
 
         For a = 50 To 59
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox8.Text) + temp(7) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox8.Text) + slope(7) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
 
         For a = 60 To 69
             EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case " + a.ToString + ":"
-            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox9.Text) + temp(8) * ((a + 20) Mod 10)).ToString + vbCrLf
+            EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + "LEVEL=" + CInt(Val(TextBox9.Text) + slope(8) * ((a + 20) Mod 10)).ToString + vbCrLf
         Next
         ' 70 °C takes the last anchor, with no interpolation.
         EQ_script.TextBox1.Text = EQ_script.TextBox1.Text + " Case 70:"
