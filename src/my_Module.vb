@@ -371,6 +371,11 @@ Module my_Module
     End Function
 
 
+    ' Line 32 holds the interval, so the eighth NTC type stands on line 36.
+    Private Function ntc_type_line(ByVal i As Integer) As Integer
+        Return If(i < 8, i + 24, 36)
+    End Function
+
     Public Sub load_setting_ini()
         Dim b(10240) As String
         b = IO.File.ReadAllLines(Application.StartupPath & "/风扇控制脚本/setting.ini")
@@ -400,16 +405,11 @@ Module my_Module
             End If
 
         Next
-        ' Line 32 holds the interval, so the eighth NTC type stands on line 36.
         For i = 1 To 8
-            NTC_temp_ntc_type(i) = Val(b(If(i < 8, 24 + i, 36)))
+            NTC_temp_ntc_type(i) = Val(b(ntc_type_line(i)))
         Next
-        ' A timer interval must be at least 1 ms; the clamp below raises it to 1000.
-        main.Timer2.Interval = Math.Max(1, Val(b(32)))
         ' Intervals under 1000 ms are raised to 1000, so the seconds shown are at least 1.
-        If main.Timer2.Interval < 1000 Then
-            main.Timer2.Interval = 1000
-        End If
+        main.Timer2.Interval = Math.Max(1000, Val(b(32)))
         ' Converts milliseconds to seconds. For example, 2500 gives 2.5, which rounds to 2 on both
         ' the track bar and the label.
         main.TrackBar1.Value = main.Timer2.Interval / 1000
@@ -449,7 +449,7 @@ Module my_Module
                 b(i + 16) = "0"
             End If
 
-            b(If(i < 8, i + 24, 36)) = NTC_temp_ntc_type(i).ToString
+            b(ntc_type_line(i)) = NTC_temp_ntc_type(i).ToString
         Next
 
         ' Stored in milliseconds, and load_setting_ini divides it by 1000 for display.
